@@ -187,3 +187,30 @@ Public Class s_MemHepCChecklistActivity_Result
     Private m_FlwupActCodeDates As String
 
 End Class
+
+''' <summary>
+''' One row per provider site: the value and the text of the provider drop-down.
+''' </summary>
+Public Class s_GetDDLProviders_Result
+
+    Public Property ProviderSite_LinkID() As Integer
+        Get
+            Return m_ProviderSite_LinkID
+        End Get
+        Set
+            m_ProviderSite_LinkID = value
+        End Set
+    End Property
+    Private m_ProviderSite_LinkID As Integer
+
+    Public Property SiteNameAddress() As String
+        Get
+            Return m_SiteNameAddress
+        End Get
+        Set
+            m_SiteNameAddress = value
+        End Set
+    End Property
+    Private m_SiteNameAddress As String
+
+End Class
