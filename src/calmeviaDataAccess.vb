@@ -149,7 +149,7 @@ Public Class calmeviaDataAccess
                                                                    .LabEvent = hcv.i.DDLGroupItemTypeName,
                                                                    .ServiceNeedId = hcv.s.ServiceNeedId,
                                                                    .TestDate = hcv.s.TestDate,
-                                                                   .TestReceivedDate = CType(hcv.s.TestReceivedDate, Date),
+                                                                   .TestReceivedDate = If(hcv.s.TestReceivedDate, Date.MinValue),
                                                                    .CreateDate = hcv.s.CreateDate})
 
         ' The query is returned unexecuted and runs when the caller enumerates it.

@@ -166,7 +166,9 @@ Public Class HepCTests
         Dim need = AddNeed(memberId, Open)
         Dim access As New calmeviaDataAccess
         Dim older = access.MemberHepCViralLoadAddUpdate(NewViralLoad(memberId, need, 19))
-        Dim newer = access.MemberHepCViralLoadAddUpdate(NewViralLoad(memberId, need, 21))
+        Dim notReceived = NewViralLoad(memberId, need, 21)
+        notReceived.TestReceivedDate = Nothing
+        Dim newer = access.MemberHepCViralLoadAddUpdate(notReceived)
         Run(New calmeviaEntities, "UPDATE tblMemHepCViralLoad SET CreateDate = CreateDate - INTERVAL 1 DAY WHERE HepCViralLoadId = {0}", older)
         access.MemberHepCViralLoadAddUpdate(NewViralLoad(memberId, AddNeed(memberId, Open)))
 
@@ -174,7 +176,7 @@ Public Class HepCTests
 
         Assert.Equal({newer, older}, loads.Select(Function(v) v.HepCViralLoadId))
         Assert.Equal({"SVR12", "Week 4"}, loads.Select(Function(v) v.LabEvent))
-        Assert.Equal(#3/6/2026#, loads(0).TestReceivedDate)
+        Assert.Equal({Date.MinValue, #3/6/2026#}, loads.Select(Function(v) v.TestReceivedDate))
     End Sub
 
     <Fact>
