@@ -1,6 +1,6 @@
-' Part of the MariaDB stand-in for the SQL Server database: lets MySql.Data 6.9 read the charset name utf8mb3 that MariaDB gives for information_schema and
-' SHOW WARNINGS, by aliasing it to utf8. Listed under <entityFramework><interceptors> in App.config, it is made
-' before the first connection and intercepts nothing.
+' Part of the MariaDB stand-in for the SQL Server database: lets MySql.Data 6.9 read the charset name utf8mb3
+' that MariaDB gives for information_schema and SHOW WARNINGS, by aliasing it to utf8. Listed under
+' <entityFramework><interceptors> in App.config, it is made before the first connection and intercepts nothing.
 Imports System.Collections
 Imports System.Data.Entity.Infrastructure.Interception
 Imports System.Reflection

@@ -2,6 +2,7 @@
 # Stand-in for the library's SQL Server: starts a private MariaDB on 127.0.0.1:3307 (unless it already answers)
 # and reloads stubs/schema.sql, so that every run starts from the same rows.
 set -e
+PATH=$PATH:/usr/sbin
 here=$(cd "$(dirname "$0")" && pwd)
 dir=${STANDIN_DB_DIR:-/tmp/edmdravono-mariadb}
 sock=$dir/mariadb.sock
