@@ -22,13 +22,13 @@ Public Class DropDownTests
 
     <Fact>
     Public Sub GetDDLItemsByGroup_GivesActiveItemsOfTheGroupInEachSortOrder()
-        Dim group = AddGroup("Group" & NewId())
+        Dim name = "Group" & NewId()
+        Dim group = AddGroup(name)
         Dim b = AddItem(group, "Beta", 1)
         Dim a = AddItem(group, "Alpha", 2)
         Dim c = AddItem(group, "Gamma", 3)
         AddItem(group, "Delta", 4, active:=False)
         AddItem(AddGroup("Other" & NewId()), "Alpha", 1)
-        Dim name = New calmeviaEntities().tlkpDDLGroupTypes.Find(group).DDLGroupTypeName
         Dim access As New calmeviaDataAccess
 
         Assert.Equal({a, b, c}, access.GetDDLItemsByGroup(name, 1).Select(Function(i) i.DDLGroupItemTypeID))
