@@ -31,6 +31,8 @@ Public Class calmeviaDataAccess
             Return x.ToList()
         Catch ex As Exception
             Throw ex
+        Finally
+            db.Dispose()
         End Try
     End Function
 
@@ -67,6 +69,8 @@ Public Class calmeviaDataAccess
 
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
 
     End Function
@@ -121,6 +125,8 @@ Public Class calmeviaDataAccess
             Return _HepCServiceNeed
         Catch ex As Exception
             Throw ex
+        Finally
+            db.Dispose()
         End Try
 
     End Function
@@ -269,6 +275,8 @@ Public Class calmeviaDataAccess
             Return memHepC.ToList()
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
     End Function
 
@@ -294,6 +302,8 @@ Public Class calmeviaDataAccess
             Return HepCClinicalMonitoring.ToList
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
     End Function
 
@@ -338,6 +348,8 @@ Public Class calmeviaDataAccess
         Catch ex As Exception
             Throw ex
 
+        Finally
+            casOption.Dispose()
         End Try
 
     End Function
@@ -351,6 +363,8 @@ Public Class calmeviaDataAccess
             Return RetValue.SingleOrDefault
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
     End Function
 
@@ -364,6 +378,8 @@ Public Class calmeviaDataAccess
             Return RetValue
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
     End Function
 
@@ -378,6 +394,8 @@ Public Class calmeviaDataAccess
             Return memHepCViralLoad.ToList()
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
     End Function
 
@@ -404,6 +422,8 @@ Public Class calmeviaDataAccess
 
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
 
     End Function
@@ -432,6 +452,8 @@ Public Class calmeviaDataAccess
 
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
     End Function
 
@@ -447,6 +469,8 @@ Public Class calmeviaDataAccess
 
         Catch ex As Exception
             Throw ex
+        Finally
+            casOption.Dispose()
         End Try
     End Function
 

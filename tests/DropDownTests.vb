@@ -18,6 +18,7 @@ Public Class DropDownTests
 
         Assert.Equal("Harlem Clinic, 1 Main St, Albany", providers.Single(Function(p) p.ProviderSite_LinkID = first).SiteNameAddress)
         Assert.Equal("Bronx Clinic, 1 Main St, Albany", providers.Single(Function(p) p.ProviderSite_LinkID = second).SiteNameAddress)
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() Call New calmeviaDataAccess().GetDDLProviders()))
     End Sub
 
     <Fact>
@@ -35,6 +36,7 @@ Public Class DropDownTests
         Assert.Equal({c, b, a}, access.GetDDLItemsByGroup(name, 2).Select(Function(i) i.DDLGroupItemTypeID))
         Assert.Equal({b, a, c}, access.GetDDLItemsByGroup(name, 3).Select(Function(i) i.DDLGroupItemTypeID))
         Assert.Equal({c, a, b}, access.GetDDLItemsByGroup(name, 4).Select(Function(i) i.DDLGroupItemTypeID))
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() access.GetDDLItemsByGroup(name, 1)))
     End Sub
 
     <Fact>

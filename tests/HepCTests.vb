@@ -17,6 +17,7 @@ Public Class HepCTests
 
         Assert.Equal({newest, record}, {need.ServNeedId, need.ActiveHepCRecId})
         Assert.Equal(#2/3/2026#, need.ServNeedOpenedDate)
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() access.GetMemActiveServiceNeedId(memberId)))
     End Sub
 
     <Fact>
@@ -74,6 +75,7 @@ Public Class HepCTests
         Assert.Equal(id, access.MemberHepCInfoAddUpdate(saved))
         Dim updated = access.GettblMemHepCInfoHepCId(id).Single()
         Assert.Equal({Nothing, "Roy", False}, {updated.GenotypeId, updated.ContactLastName, updated.NonPar})
+        Assert.Equal(2, ConnectionsDisposedBy(Sub() access.GettblMemHepCInfoHepCId(access.MemberHepCInfoAddUpdate(saved))))
 
         saved.MemHepCInfoId = id + 1000000
         Assert.Equal(-4, access.MemberHepCInfoAddUpdate(saved))
@@ -99,6 +101,7 @@ Public Class HepCTests
                      {row.Genotype, row.DiagnosticMethod, row.PrevTreatmentResp, row.Cirrhosis, row.FibrosisScore, row.SiteNameAddress})
         Assert.Equal(5, row.CirrhosisId.Value)
         Assert.Equal({firstNeed, secondNeed}, access.GetMemHepClinical(memberId, "ServiceNeedId Asc").Select(Function(r) r.ServiceNeedId))
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() access.GetMemHepClinical(memberId, Nothing)))
     End Sub
 
     <Fact>
@@ -116,6 +119,8 @@ Public Class HepCTests
         Assert.Equal(0, access.MemHepCInfoDelete(other, need + 1))
         Assert.Equal(1, access.MemHepCInfoDelete(other, need))
         Assert.Empty(access.GettblMemHepCInfoHepCId(other))
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() access.MemberHepCInfoDelete(info)))
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() access.MemHepCInfoDelete(other, need)))
     End Sub
 
     <Fact>
@@ -136,9 +141,10 @@ Public Class HepCTests
         Dim updated = access.GettblMemHepCViralLoadId(id).Single()
         Assert.Equal(15, updated.HepCViralLoad)
         Assert.Null(updated.TestReceivedDate)
+        Assert.Equal(2, ConnectionsDisposedBy(Sub() access.GettblMemHepCViralLoadId(access.MemberHepCViralLoadAddUpdate(saved))))
 
         saved.HepCViralLoadId = id + 1000000
-        Assert.Throws(Of InvalidOperationException)(Function() access.MemberHepCViralLoadAddUpdate(saved))
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() Assert.Throws(Of InvalidOperationException)(Function() access.MemberHepCViralLoadAddUpdate(saved))))
     End Sub
 
     <Fact>
@@ -158,6 +164,7 @@ Public Class HepCTests
         Assert.Equal({latest, week4, baseline, earlier}, access.GettblMemHepcViralLoad(memberId, "").Select(Function(v) v.HepCViralLoadId))
         Assert.Equal({baseline, week4, latest, earlier}, access.GettblMemHepcViralLoad(memberId, "ServiceNeedId Desc, HepCViralLoadId").
                      Select(Function(v) v.HepCViralLoadId))
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() access.GettblMemHepcViralLoad(memberId, "")))
     End Sub
 
     <Fact>
@@ -189,6 +196,7 @@ Public Class HepCTests
         Assert.Equal(1, access.MemberHepCViralLoadDelete(load))
         Assert.Empty(access.GettblMemHepCViralLoadId(load.HepCViralLoadId))
         Assert.Equal(0, access.MemberHepCViralLoadDelete(load))
+        Assert.Equal(1, ConnectionsDisposedBy(Sub() access.MemberHepCViralLoadDelete(load)))
     End Sub
 
     <Fact>

@@ -1,4 +1,7 @@
 Imports System.Data.Entity
+Imports System.Data.Entity.Infrastructure.Interception
+Imports System.Runtime.Remoting.Messaging
+Imports System.Runtime.Remoting.Proxies
 Imports EDMDravoNo
 Imports Xunit
 
@@ -62,4 +65,35 @@ Module TestRows
             .LabTestEventId = labTestEventId, .ServiceNeedId = serviceNeedId, .TestDate = #3/4/2026#,
             .TestReceivedDate = #3/6/2026#, .StaffCreatorId = 7, .StaffModifiedId = 7}
     End Function
+
+    ''' <summary>How many database connections the action disposes, as a context does when it is disposed.</summary>
+    Function ConnectionsDisposedBy(action As Action) As Integer
+        Dim counter As New DisposedCounter
+        Dim interceptor = DirectCast(counter.GetTransparentProxy(), IDbConnectionInterceptor)
+        DbInterception.Add(interceptor)
+        Try
+            action()
+        Finally
+            DbInterception.Remove(interceptor)
+        End Try
+        Return counter.Count
+    End Function
+
+    ''' <summary>A connection interceptor that counts its Disposed calls and lets every other call pass.</summary>
+    Private Class DisposedCounter
+        Inherits RealProxy
+        Public Count As Integer
+
+        Sub New()
+            MyBase.New(GetType(IDbConnectionInterceptor))
+        End Sub
+
+        Public Overrides Function Invoke(message As IMessage) As IMessage
+            Dim methodCall = DirectCast(message, IMethodCallMessage)
+            Dim result As Object = Nothing
+            If methodCall.MethodName = "Disposed" Then Count += 1
+            If methodCall.MethodName = "Equals" Then result = methodCall.Args(0) Is GetTransparentProxy()
+            Return New ReturnMessage(result, Nothing, 0, methodCall.LogicalCallContext, methodCall)
+        End Function
+    End Class
 End Module
