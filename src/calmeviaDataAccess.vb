@@ -244,9 +244,6 @@ Public Class calmeviaDataAccess
     ''' all five groups come back in one list.
     ''' </summary>
     Function GetAllClinicalDDLItemsByGroup() As IEnumerable(Of tlkpDDLGroupItemType)
-        Dim result As IEnumerable(Of tlkpDDLGroupItemType)
-
-
         Dim casOption As New calmeviaEntities
         Try
             Dim getDDLItems = From s In casOption.tlkpDDLGroupItemTypes
@@ -257,8 +254,7 @@ Public Class calmeviaDataAccess
                                    s.tlkpDDLGroupType.DDLGroupTypeName = "DiagnosticMethod"
 
             ' The query is still unexecuted here and runs when the caller enumerates it.
-            result = getDDLItems
-            Return result
+            Return getDDLItems
 
         Catch ex As Exception
             Throw ex
@@ -373,9 +369,7 @@ Public Class calmeviaDataAccess
         Try
             ' .Value throws when the procedure returns no row or a null value, unlike
             ' MemberHepCInfoDelete, which returns 0 in that case.
-            Dim RetValue As Integer? = casOption.MemHepCInfoDelete(MemHepCInfoId, serviceNeedId).FirstOrDefault.Value
-
-            Return RetValue
+            Return casOption.MemHepCInfoDelete(MemHepCInfoId, serviceNeedId).FirstOrDefault.Value
         Catch ex As Exception
             Throw ex
         Finally
@@ -445,10 +439,7 @@ Public Class calmeviaDataAccess
 
             ' Unlike the info save, .Value throws InvalidOperationException when the procedure
             ' returns no row or a null value, so no sentinel is ever returned here.
-            Dim Result As Integer? = MemHepCViralLoadID.FirstOrDefault.Value
-
-
-            Return Result
+            Return MemHepCViralLoadID.FirstOrDefault.Value
 
         Catch ex As Exception
             Throw ex
@@ -463,9 +454,7 @@ Public Class calmeviaDataAccess
 
             Dim RetValue = casOption.MemHepCViralLoadDelete(tblMemHepCViral.HepCViralLoadId)
             ' .Value throws when the procedure returns no row or a null value.
-            Dim Result As Integer? = RetValue.FirstOrDefault.Value
-
-            Return Result
+            Return RetValue.FirstOrDefault.Value
 
         Catch ex As Exception
             Throw ex
